@@ -1,0 +1,60 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class mFrmH0511MT
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' このフォームの dispose
+    ''' コンポーネントの一覧をクリーンアップするために
+    ''' </summary>
+    ''' <remarks>
+    ''' </remarks>
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>
+    ''' 必要なデザイナ変数 です
+    ''' </summary>
+    ''' <remarks>
+    ''' </remarks>
+    Private components As System.ComponentModel.IContainer
+
+    ''' <summary>
+    ''' デザイナ サポート に必要なメソッドです
+    ''' このメソッドの内容をコード エディタで変更しないでください。
+    ''' </summary>
+    ''' <remarks>
+    ''' </remarks>
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'FrmH0511MT
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(224, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(104, 19)
+        Me.ControlBox = False
+        Me.Enabled = False
+        Me.ForeColor = System.Drawing.Color.White
+        Me.KeyPreview = True
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "mFrmH0511MT"
+        Me.ShowIcon = False
+        Me.ShowInTaskbar = False
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Tag = ""
+        Me.TransparencyKey = System.Drawing.Color.White
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class
