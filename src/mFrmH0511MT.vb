@@ -499,6 +499,8 @@ Public Class mFrmH0511MT
             ' ShowDialog blocks until the range dialog closes, and closing this form then ends the
             ' application.
             .ShowDialog()
+            ' Mono ignores Close on a disabled form, and the designer disables this one.
+            Me.Enabled = True
             Me.Close()
         End With
 
