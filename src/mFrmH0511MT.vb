@@ -351,6 +351,8 @@ Public Class mFrmH0511MT
     Private Sub FrmH0511MT_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         Dim intFkey As Integer
+        ' Mono still raises Shown after a Close in Load (message 90); the form is disposed by then.
+        If Me.IsDisposed Then Exit Sub
 
         With gFrmプリント範囲
             AddHandler .Frmプリント範囲_ShownGo, AddressOf gFrmプリント範囲_ShownGo
@@ -499,7 +501,7 @@ Public Class mFrmH0511MT
             ' ShowDialog blocks until the range dialog closes, and closing this form then ends the
             ' application.
             .ShowDialog()
-            ' Mono ignores Close on a disabled form, and the designer disables this one.
+            ' Mono ignores Close on a disabled form, and the designer and ShowDialog disable this one.
             Me.Enabled = True
             Me.Close()
         End With
@@ -579,6 +581,7 @@ Public Class mFrmH0511MT
                 End With
 
                 sr.Close()
+                Me.Enabled = True
                 Call Me.Close()
             End Try
 
