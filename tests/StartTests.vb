@@ -1,19 +1,52 @@
+Imports System.Collections.Generic
+
+''' <summary>
+''' 起動：範囲画面、画面定義ファイルの作成・読込・読込エラー
+''' </summary>
 Public Class StartTests
 
+    Private ReadOnly mstr画面定義 As String = IO.Path.Combine(UiDriver.mstrINI, "H0511MT_特売指示確認表.xml")
+
     <Fact>
-    Public Sub Start_opens_the_range_dialog()
+    Public Sub Start_opens_the_range_dialog_and_writes_the_definition_file()
+        Dim strSeen As String = ""
+        IO.File.Delete(mstr画面定義)
+        UiDriver.Run(UiDriver.OnDialog(Sub(dlg)
+                                           With dlg.CntHP
+                                               strSeen = dlg.Text & "|" & .mcntHP_NAME(1) & "|" & .mcntHP_NAME(4) & "|" & .mcntHP_NAME(6) & "|" & .mcntHP_NAME(8)
+                                           End With
+                                           With dlg.CntFP
+                                               strSeen &= "|" & .mcntFPstrB_NAME(1) & .mcntFPstrB_NAME(5) & .mcntFPstrB_NAME(6) & .mcntFPstrB_NAME(7) & .mcntFPstrB_NAME(8)
+                                           End With
+                                           strSeen &= "|" & dlg.txt日付From.Text & "|" & dlg.txt日付To.Text & "|" & (dlg.ActiveControl Is dlg.txt店舗From)
+                                           strSeen &= "|" & gintIniCYOUAI & gint数量少数桁 & gintSyohnTenpoLock & gintEOSCD & gintUkinKubn & gintDkinKubn
+                                           UiDriver.Press(dlg, Keys.F1)
+                                       End Sub))
+        Dim strToday As String = Format(Now, "yyyy/MM/dd")
+        Assert.Equal("特売指示確認表|H0511MT|1|1|00001|終了表示即印字ＰＤＦＣＳＶ|" & strToday & "|" & strToday & "|True|120110", strSeen)
+        Assert.True(IO.File.Exists(mstr画面定義))
+    End Sub
+
+    <Fact>
+    Public Sub Next_start_reads_the_definition_file_and_a_broken_one_shows_message_90()
         Dim strTitle As String = ""
-        GetType(ModH0511MT_Main).TypeInitializer.Invoke(Nothing, Nothing)
-        Using drv As New UiDriver(Function(frm)
-                                      If frm IsNot gFrmプリント範囲 Then Return False
-                                      strTitle = gFrmプリント範囲.CntHP.mcntHP_NAME(0) & "|" & gFrmプリント範囲.txt日付From.Text & "|" & (gFrmプリント範囲.ActiveControl Is gFrmプリント範囲.txt店舗From)
-                                      UiDriver.Press(frm, Keys.F1)
-                                      Return True
-                                  End Function)
-            mFrmH0511MT.Main()
-            Assert.Equal("", drv.mstrError)
-        End Using
-        Assert.Equal("特売指示確認表|" & Format(Now, "yyyy/MM/dd") & "|True", strTitle)
+        Dim lstMsg As New List(Of String)
+        Dim enc As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
+        UiDriver.Run(UiDriver.OnDialog(Sub(dlg) UiDriver.Press(dlg, Keys.F1)))
+        Dim strDef As String = IO.File.ReadAllText(mstr画面定義, enc)
+        Try
+            IO.File.WriteAllText(mstr画面定義, strDef.Replace(",特売指示確認表 ", ",特売確認テスト表"), enc)
+            UiDriver.Run(UiDriver.OnDialog(Sub(dlg)
+                                               strTitle = dlg.Text
+                                               UiDriver.Press(dlg, Keys.F1)
+                                           End Sub))
+            IO.File.WriteAllText(mstr画面定義, "<XmlData><Xml名称>", enc)
+            UiDriver.Run(UiDriver.OnMsg(lstMsg))
+        Finally
+            IO.File.WriteAllText(mstr画面定義, strDef, enc)
+        End Try
+        Assert.Equal("特売確認テスト表", strTitle)
+        Assert.Equal({"画面定義ファイルが読み込めません。"}, lstMsg)
     End Sub
 
 End Class
