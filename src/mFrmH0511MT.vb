@@ -1620,7 +1620,7 @@ Public Class mFrmH0511MT
 
         intI = 0
 
-        gFrmプリント範囲.CntFP.mcntFPintPbar(0) = gDBTableM.Rows.Count
+        gFrmプリント範囲.CntFP.mcntFPintPbar(0) = gdtbMain.Rows.Count
         gFrmプリント範囲.CntFP.mcntFPintPbar(1) = intI
 
         fncCSV_Write_Item = True

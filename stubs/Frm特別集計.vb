@@ -27,10 +27,15 @@ Namespace Frm特別集計
             Me.ShowInTaskbar = False
         End Sub
 
-        Protected Overrides Sub OnShown(ByVal e As EventArgs)
-            MyBase.OnShown(e)
-            subデータ集計()
-            Me.Close()
+        ''' <summary>
+        ''' 表示のたびに集計して閉じる（Shown は初回だけなので VisibleChanged で）
+        ''' </summary>
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Me.Visible Then
+                subデータ集計()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
+            End If
         End Sub
 
         ''' <summary>
