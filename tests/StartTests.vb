@@ -5,12 +5,9 @@ Imports System.Collections.Generic
 ''' </summary>
 Public Class StartTests
 
-    Private ReadOnly mstr画面定義 As String = IO.Path.Combine(UiDriver.mstrINI, "H0511MT_特売指示確認表.xml")
-
     <Fact>
     Public Sub Start_opens_the_range_dialog_and_writes_the_definition_file()
         Dim strSeen As String = ""
-        IO.File.Delete(mstr画面定義)
         UiDriver.Run(UiDriver.OnDialog(Sub(dlg)
                                            With dlg.CntHP
                                                strSeen = dlg.Text & "|" & .mcntHP_NAME(1) & "|" & .mcntHP_NAME(4) & "|" & .mcntHP_NAME(6) & "|" & .mcntHP_NAME(8)
@@ -24,7 +21,7 @@ Public Class StartTests
                                        End Sub))
         Dim strToday As String = Format(Now, "yyyy/MM/dd")
         Assert.Equal("特売指示確認表|H0511MT|1|1|00001|終了表示即印字ＰＤＦＣＳＶ|" & strToday & "|" & strToday & "|True|120110", strSeen)
-        Assert.True(IO.File.Exists(mstr画面定義))
+        Assert.True(IO.File.Exists(UiDriver.mstr画面定義))
     End Sub
 
     <Fact>
@@ -33,18 +30,14 @@ Public Class StartTests
         Dim lstMsg As New List(Of String)
         Dim enc As Text.Encoding = Text.Encoding.GetEncoding("Shift_JIS")
         UiDriver.Run(UiDriver.OnDialog(Sub(dlg) UiDriver.Press(dlg, Keys.F1)))
-        Dim strDef As String = IO.File.ReadAllText(mstr画面定義, enc)
-        Try
-            IO.File.WriteAllText(mstr画面定義, strDef.Replace(",特売指示確認表 ", ",特売確認テスト表"), enc)
-            UiDriver.Run(UiDriver.OnDialog(Sub(dlg)
+        Dim strDef As String = IO.File.ReadAllText(UiDriver.mstr画面定義, enc)
+        IO.File.WriteAllText(UiDriver.mstr画面定義, strDef.Replace(",特売指示確認表 ", ",特売確認テスト表"), enc)
+        UiDriver.RunKeep(UiDriver.OnDialog(Sub(dlg)
                                                strTitle = dlg.Text
                                                UiDriver.Press(dlg, Keys.F1)
                                            End Sub))
-            IO.File.WriteAllText(mstr画面定義, "<XmlData><Xml名称>", enc)
-            UiDriver.Run(UiDriver.OnMsg(lstMsg))
-        Finally
-            IO.File.WriteAllText(mstr画面定義, strDef, enc)
-        End Try
+        IO.File.WriteAllText(UiDriver.mstr画面定義, "<XmlData><Xml名称>", enc)
+        UiDriver.RunKeep(UiDriver.OnMsg(lstMsg))
         Assert.Equal("特売確認テスト表", strTitle)
         Assert.Equal({"画面定義ファイルが読み込めません。"}, lstMsg)
     End Sub

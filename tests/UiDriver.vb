@@ -17,7 +17,7 @@ Friend Class UiDriver
 
     Private ReadOnly mqueStep As New Queue(Of Func(Of Form, Boolean))
     Private WithEvents mtmr As New Timer With {.Interval = 100}
-    Private ReadOnly mdtmLimit As DateTime = Now.AddSeconds(60)
+    Private ReadOnly mdtmLimit As DateTime = Now.AddSeconds(30)
     Private mstrError As String = ""
 
     Private Sub New(ByVal fncSteps() As Func(Of Form, Boolean))
@@ -27,11 +27,14 @@ Friend Class UiDriver
         mtmr.Start()
     End Sub
 
+    Public Shared ReadOnly mstr画面定義 As String = IO.Path.Combine(mstrINI, "H0511MT_特売指示確認表.xml")
+
     ''' <summary>
-    ''' 共通設定を既定値に戻して起動
+    ''' 共通設定と画面定義を消して（既定値で）起動
     ''' </summary>
     Public Shared Sub Run(ByVal ParamArray fncSteps() As Func(Of Form, Boolean))
         IO.File.Delete(mstr初期設定)
+        IO.File.Delete(mstr画面定義)
         RunKeep(fncSteps)
     End Sub
 
@@ -40,6 +43,7 @@ Friend Class UiDriver
     ''' </summary>
     Public Shared Sub RunWith(ByVal subSet As Action(Of clsCommDB.初期設定), ByVal ParamArray fncSteps() As Func(Of Form, Boolean))
         Dim udt As New clsCommDB.初期設定
+        IO.File.Delete(mstr画面定義)
         subSet(udt)
         IO.Directory.CreateDirectory(mstrINI)
         Using sw As New IO.StreamWriter(mstr初期設定, False, Text.Encoding.GetEncoding("Shift_JIS"))
@@ -76,12 +80,10 @@ Friend Class UiDriver
         If mqueStep.Count > 0 AndAlso Now > mdtmLimit Then
             mstrError &= "time out; top form: " & If(frmTop Is Nothing, "", frmTop.Text)
         End If
+        ' 失敗したら一番上の画面から閉じていき、Main を戻す
         If mstrError <> "" AndAlso frmTop IsNot Nothing Then
-            mtmr.Stop()
-            For Each frm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
-                frm.Enabled = True
-                frm.Close()
-            Next
+            frmTop.Enabled = True
+            frmTop.Close()
         End If
     End Sub
 
