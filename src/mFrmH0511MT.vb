@@ -1284,9 +1284,9 @@ Public Class mFrmH0511MT
 
                         ReDim findKEYS(0)
 
-                        ' Rows are merged into gdtbColor by CD and never removed, so the lists
-                        ' keep entries from earlier store choices. Rows.Find requires gdtbColor to
-                        ' have a primary key.
+                        ' gdtbColor is emptied first, so the lists hold only this store choice's
+                        ' sales. Rows.Find requires gdtbColor to have a primary key.
+                        .gdtbColor.Clear()
                         For intI = 0 To gdtbToknm.Rows.Count - 1
                             Row = gdtbToknm.Rows(intI)
                             findKEYS(0) = CInt(Row("CD"))
@@ -1299,11 +1299,11 @@ Public Class mFrmH0511MT
                             End If
                         Next
 
-                        ' Both combo boxes are bound to the same table, so on the same form they
-                        ' share one binding position.
-                        .cboカラーFrom.DataSource = .gdtbColor
+                        ' Each combo box gets its own view of the table, so each keeps its own
+                        ' binding position.
+                        .cboカラーFrom.DataSource = New DataView(.gdtbColor)
                         .cboカラーFrom.DisplayMember = "NM"
-                        .cboカラーto.DataSource = .gdtbColor
+                        .cboカラーto.DataSource = New DataView(.gdtbColor)
                         .cboカラーto.DisplayMember = "NM"
                 End Select
             End If
