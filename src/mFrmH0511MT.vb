@@ -1939,7 +1939,7 @@ Public Class mFrmH0511MT
             End If
 
             '日付範囲
-            If gudt項目Data(1).mintFlag = 0 Then
+            If gudt項目Data(3).mintFlag = 0 Then
                 .gintInDate_F = 0
                 .gintInDate_T = 99999999
             Else
