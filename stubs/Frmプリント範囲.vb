@@ -459,8 +459,10 @@ Namespace Frmプリント範囲
 
         Private Sub subTxt_Enter(ByVal sender As Object, ByVal e As EventArgs)
             Dim intCode As Integer = CInt(CType(sender, Control).Tag)
-            CntFP.mcntFPstrMsg = Trim(gudt項目Data((intCode + 1) \ 2).mstrMemo1)
-            CntFP.cntsubFP_Disp(5)
+            If mblnERR_On = False Then
+                CntFP.mcntFPstrMsg = Trim(gudt項目Data((intCode + 1) \ 2).mstrMemo1)
+                CntFP.cntsubFP_Disp(5)
+            End If
             RaiseEvent Frmプリント範囲_Got(intCode)
         End Sub
 
