@@ -412,7 +412,7 @@ Namespace Frmプリント範囲
                     sub担当者変更()
                 Case Else
                     fnc入力チェック()
-            RaiseEvent Frmプリント範囲_Out(intKey)
+                    RaiseEvent Frmプリント範囲_Out(intKey)
             End Select
         End Sub
 
@@ -528,15 +528,11 @@ Namespace Frmプリント範囲
         End Function
 
         Private Function fncName_Get(ByVal intItem As Integer, ByVal strTable As String, ByVal intCd As Integer) As String
-            Dim dtrRow As DataRow
-            If gudt項目Data(intItem).mintFlag <> 1 Then
-                Return ""
+            Dim strName As String = ""
+            If gudt項目Data(intItem).mintFlag = 1 Then
+                fncName(strName, mcnnMate, strTable, "KAISYA", gobjCommDB.Xml初期設定.Xml会社, "CD", intCd)
             End If
-            dtrRow = fncRow(mcnnMate, strTable, "KAISYA", gobjCommDB.Xml初期設定.Xml会社, "CD", intCd)
-            If dtrRow Is Nothing Then
-                Return ""
-            End If
-            Return CStr(dtrRow("NM"))
+            Return strName
         End Function
 
     End Class

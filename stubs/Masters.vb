@@ -23,6 +23,16 @@ Friend Module modStandIn
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' 一致する行の名称（NM）を strName に（なければ ""）。見つかったか
+    ''' </summary>
+    Friend Function fncName(ByRef strName As String, ByVal cnnMate As Oracle.DataAccess.Client.OracleConnection, ByVal strTable As String, _
+                            ByVal ParamArray objKeys() As Object) As Boolean
+        Dim dtrRow As DataRow = fncRow(cnnMate, strTable, objKeys)
+        strName = If(dtrRow Is Nothing, "", CStr(dtrRow("NM")))
+        Return dtrRow IsNot Nothing
+    End Function
+
 End Module
 
 Namespace clsTENPO
@@ -130,13 +140,7 @@ Namespace clsSNAME
         ''' mintKaisya, mintMain, mlngSub の名称を mstrSname_Name に
         ''' </summary>
         Public Function fncSname_Check() As Boolean
-            Dim dtrRow As DataRow = fncRow(mcnnMate, "SNAME", "KAISYA", mintKaisya, "MAIN", mintMain, "SUB", mlngSub)
-            mstrSname_Name = ""
-            If dtrRow Is Nothing Then
-                Return False
-            End If
-            mstrSname_Name = CStr(dtrRow("NM"))
-            Return True
+            Return fncName(mstrSname_Name, mcnnMate, "SNAME", "KAISYA", mintKaisya, "MAIN", mintMain, "SUB", mlngSub)
         End Function
     End Class
 End Namespace
@@ -186,13 +190,7 @@ Namespace clsTANTO
         Public mstrTANTO_Name As String = ""
 
         Public Function fncTANTO_Check() As Boolean
-            Dim dtrRow As DataRow = fncRow(mcnnMate, "TANTO", "KAISYA", mintKAISYA, "CD", mlngCD)
-            mstrTANTO_Name = ""
-            If dtrRow Is Nothing Then
-                Return False
-            End If
-            mstrTANTO_Name = CStr(dtrRow("NM"))
-            Return True
+            Return fncName(mstrTANTO_Name, mcnnMate, "TANTO", "KAISYA", mintKAISYA, "CD", mlngCD)
         End Function
     End Class
 End Namespace
@@ -209,13 +207,7 @@ Namespace clsKMF
         Public mstrKmf_Name As String = ""
 
         Public Function fncKmf_Check() As Boolean
-            Dim dtrRow As DataRow = fncRow(mcnnMate, "KMF", "KAISYA", mintKaisya, "CD", mlngCd)
-            mstrKmf_Name = ""
-            If dtrRow Is Nothing Then
-                Return False
-            End If
-            mstrKmf_Name = CStr(dtrRow("NM"))
-            Return True
+            Return fncName(mstrKmf_Name, mcnnMate, "KMF", "KAISYA", mintKaisya, "CD", mlngCd)
         End Function
     End Class
 End Namespace

@@ -62,12 +62,7 @@ Public Class CsvTests
     Public Sub Exit_writes_operator_and_csv_folder_back_for_the_next_start()
         Dim strSeen As String = ""
         UiDriver.Run(UiDriver.OnDialog(Sub(dlg) UiDriver.Click(dlg, 13)),
-                     Function(frm)
-                         If frm.Text <> "担当者" Then Return False
-                         frm.Controls.OfType(Of TextBox)().First().Text = "2"
-                         CType(frm.AcceptButton, Button).PerformClick()
-                         Return True
-                     End Function,
+                     UiDriver.OnOperator("2"),
                      UiDriver.OnDialog(Sub(dlg) UiDriver.Press(dlg, Keys.F8)),
                      UiDriver.OnFileDialog(IO.Path.Combine(mstrDir, "d.csv")),
                      UiDriver.OnDialog(Sub(dlg) UiDriver.Press(dlg, Keys.F1)))

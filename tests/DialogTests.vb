@@ -52,12 +52,7 @@ Public Class DialogTests
     Public Sub Shift_F1_refuses_an_unknown_operator()
         Dim strSeen As String = ""
         UiDriver.Run(UiDriver.OnDialog(Sub(dlg) UiDriver.Click(dlg, 13)),
-                     Function(frm)
-                         If frm.Text <> "担当者" Then Return False
-                         frm.Controls.OfType(Of TextBox)().First().Text = "99"
-                         CType(frm.AcceptButton, Button).PerformClick()
-                         Return True
-                     End Function,
+                     UiDriver.OnOperator("99"),
                      UiDriver.OnDialog(Sub(dlg)
                                            strSeen = dlg.CntHP.mcntHP_NAME(8) & "|" & dlg.CntFP.mcntFPstrMsg & "|" & dlg.glngIni担当者
                                            UiDriver.Press(dlg, Keys.F1)

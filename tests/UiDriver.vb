@@ -127,6 +127,18 @@ Friend Class UiDriver
     End Function
 
     ''' <summary>
+    ''' 手順：担当者の入力画面に番号を入れて OK
+    ''' </summary>
+    Public Shared Function OnOperator(ByVal strCd As String) As Func(Of Form, Boolean)
+        Return Function(frm)
+                   If frm.Text <> "担当者" Then Return False
+                   frm.Controls.OfType(Of TextBox)().First().Text = strCd
+                   CType(frm.AcceptButton, Button).PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>
     ''' キー押下：フォーカスのあるコントロールへ WM_KEYDOWN を渡す（モーダル画面が開いても手順が進むよう後で実行）
     ''' </summary>
     Public Shared Sub Press(ByVal frm As Form, ByVal key As Keys)
