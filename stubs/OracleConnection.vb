@@ -14,21 +14,12 @@ Namespace Oracle.DataAccess.Client
         Public Sub New()
         End Sub
 
+        ''' <summary>
+        ''' 接続文字列（Data Source=データファイル）を持つ
+        ''' </summary>
         Public Sub New(ByVal strConnectionString As String)
             mstrConnectionString = strConnectionString
         End Sub
-
-        ''' <summary>
-        ''' 接続文字列（Data Source=データファイル）
-        ''' </summary>
-        Public Property ConnectionString() As String
-            Get
-                Return mstrConnectionString
-            End Get
-            Set(ByVal value As String)
-                mstrConnectionString = value
-            End Set
-        End Property
 
         Public ReadOnly Property State() As ConnectionState
             Get
