@@ -331,10 +331,7 @@ Module ModH0511MT_Main
     Public Const C_年月日２ As Integer = 21
     Public Const C_年月日３ As Integer = 22
     Public Const C_年月日４ As Integer = 23
-    ''' <summary>
-    ''' This has the same value as C_年月日４.
-    ''' </summary>
-    Public Const C_年月日５ As Integer = 23
+    Public Const C_年月日５ As Integer = 24
     Public Const C_店舗１ As Integer = 27
 
     'フレームボックス定数【DBNRI_FROi】型定義
