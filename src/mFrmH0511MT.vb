@@ -157,8 +157,6 @@ Public Class mFrmH0511MT
     ''' <remarks></remarks>
     Private Sub mFrmH0511MT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim strSQL As String
-
         gstrVER = "Ver " & Me.ProductVersion
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
@@ -527,7 +525,6 @@ Public Class mFrmH0511MT
     ''' <remarks></remarks>
     Private Sub subGetTenpoNM()
 
-        Dim strSQL As String = ""
         Dim cols As DataColumn() = New DataColumn(0) {}
         'テーブル名
         'テーブル 主キー設定
@@ -1214,8 +1211,6 @@ Public Class mFrmH0511MT
     ''' <remarks></remarks>
     Public Sub gFrmプリント範囲_TxtChg(ByVal e As Integer)
 
-        Dim intI As Integer
-
         With gFrmプリント範囲
             Select Case e
                 Case 1
@@ -1246,7 +1241,6 @@ Public Class mFrmH0511MT
 
     Public Sub gFrmプリント範囲_Lost(ByVal e As Integer)
         Dim findKEYS() As Object
-        Dim findEDDDD() As Object
         With gFrmプリント範囲
 
             If gFrmプリント範囲 Is Nothing Then
@@ -1430,9 +1424,6 @@ Public Class mFrmH0511MT
     ''' <remarks></remarks>
     Private Sub subＣＳＶ書出処理()
 
-        Dim strFileNm As String
-        Dim strINPUT_Data As String
-
         With gobjCommDB
             If .FncGET_MSG(26, 26) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -1457,7 +1448,6 @@ Public Class mFrmH0511MT
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileNm = gobjCommDB.mstrCSV_Write_File_Name
 
         ' Only status 0 goes on to write. The other values only choose which message is shown.
         Select Case gobjCommDB.mintCSV_Write_Status
@@ -1615,7 +1605,6 @@ Public Class mFrmH0511MT
         Dim FindData(0) As Object
         Dim FindRow As DataRow
         Dim Row As DataRow
-        Dim strJAN2 As String
         Dim blnKEKKA As Boolean
 
         intI = 0
@@ -1653,9 +1642,9 @@ Public Class mFrmH0511MT
             strData = strData & Row.Item("STRDATE").ToString & ","
             ' Only the first four characters of the time are kept, so "093000" gives "0930". Mid
             ' returns whatever is there when the value is shorter.
-            strData = strData & Mid(CStr(Row.Item("STRTIME")), 1, 4).ToString & ","
+            strData = strData & Mid(CStr(Row.Item("STRTIME")), 1, 4) & ","
             strData = strData & Row.Item("ENDDATE").ToString & ","
-            strData = strData & Mid(CStr(Row.Item("ENDTIME")), 1, 4).ToString & ","
+            strData = strData & Mid(CStr(Row.Item("ENDTIME")), 1, 4) & ","
 
             If gintRbn1_Type = 1 Then
                 strData = strData & Row.Item("JAN").ToString & ","      'ADD 2015.12.16
@@ -1752,10 +1741,6 @@ Public Class mFrmH0511MT
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
         Dim FrmP As mFrmRptPrint = New mFrmRptPrint
-        Dim strSQL As String
-        Dim strWHERE As String
-        Dim dtbDispTable As DataTable
-        Dim dtbDispTable_gin As DataTable   'ADD 2015.05.15
         Dim intPrintPageSU As Integer       'ADD 2013/07/19
         Dim FrmH0511MT_設定 As FrmH0511MT_設定
 
@@ -1922,8 +1907,6 @@ Public Class mFrmH0511MT
         Dim intTo As Integer
         Dim intFrom As Integer
 
-        Dim cntMsg As Integer
-
         With gFrm特別集計
             '店舗範囲
             If gudt項目Data(1).mintFlag = 0 Then
@@ -1983,9 +1966,6 @@ Public Class mFrmH0511MT
     Private Function subPDFFile_Out() As Integer
 
 
-        Dim strFileNm As String
-        Dim intPageSU As Integer
-
         '一覧表を作成してください(印刷中)
         gobjCommDB.mstrCSV_Write_Title = Replace((Replace(gHeaderTitle, "　", "")), " ", "") & "ＰＤＦ書出し"
         gobjCommDB.mstrCSV_Write_Path = gstrIniPDF_PATH
@@ -1993,7 +1973,6 @@ Public Class mFrmH0511MT
         gobjCommDB.mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
-        strFileNm = gobjCommDB.mstrCSV_Write_File_Name
 
         Select Case gobjCommDB.mintCSV_Write_Status
             Case 0
