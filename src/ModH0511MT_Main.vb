@@ -11,7 +11,7 @@ Module ModH0511MT_Main
     Public gstrIni端末名称 As String
     Public glngIni担当者 As Long
 
-    Public gintInt複数起動 As Integer
+    Public gintIni複数起動 As Integer
     Public gstrIniオラクル As String
     'INIファイル名取得
     Public gstrIniCSV_READ_PATH As String       'INIファイル読込順序　開始ＣＳＶ永続読込ケース

@@ -221,7 +221,7 @@ Public Class mFrmH0511MT
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
@@ -1741,7 +1741,7 @@ Public Class mFrmH0511MT
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
         Dim FrmP As mFrmRptPrint = New mFrmRptPrint
-        Dim intPrintPageSU As Integer       'ADD 2013/07/19
+        Dim intWrite_Status As Integer       'ADD 2013/07/19
         Dim FrmH0511MT_設定 As FrmH0511MT_設定
 
         With gFrmプリント範囲
@@ -1820,9 +1820,9 @@ Public Class mFrmH0511MT
 
                             ' This call only runs the file dialog and returns its status. The
                             ' report form is opened with type 3 only when the status is 0.
-                            intPrintPageSU = subPDFFile_Out()
+                            intWrite_Status = fncPDFFile_Out()
 
-                            If intPrintPageSU = 0 Then
+                            If intWrite_Status = 0 Then
                                 gintPrintType = 3
                                 FrmP.ShowDialog()
                                 FrmP = Nothing
@@ -1963,7 +1963,7 @@ Public Class mFrmH0511MT
     ''' ＰＤＦ書出処理
     ''' </summary>
     ''' <remarks></remarks>
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
 
         '一覧表を作成してください(印刷中)
@@ -2024,11 +2024,11 @@ Public Class mFrmH0511MT
 
         Fncデータ取得実行 = True
 
-        Dim strSQL_Main As String
+        Dim strSort_Main As String
 
         ' This is the DataView sort expression, ascending by store, then CD, then JAN. All three
         ' columns must exist in gdtbOutDataTable, or setting Sort throws.
-        strSQL_Main = " TENPO , CD , JAN "
+        strSort_Main = " TENPO , CD , JAN "
 
         gdtbMain.Clear()
 
@@ -2050,7 +2050,7 @@ Public Class mFrmH0511MT
 
         Dim row As DataRowView
 
-        myView.Sort = strSQL_Main
+        myView.Sort = strSort_Main
 
         For Each row In myView
             myTable.ImportRow(row.Row)
