@@ -428,10 +428,10 @@ Module ModH0511MT_Main
         Dim strRet As String = ""
         With gFrmプリント範囲
             ' The form's store flag is forced to 1 only for this lookup. Afterwards it is set from
-            ' this module's gudt項目Data(1), not from the value it had before the call.
-            .gudt項目Data(1).mintFlag = 1
+            ' this module's gudt項目Data(C_店舗), not from the value it had before the call.
+            .gudt項目Data(C_店舗).mintFlag = 1
             strRet = .fncTenpo_Nm_Get(intCd)
-            .gudt項目Data(1).mintFlag = gudt項目Data(1).mintFlag
+            .gudt項目Data(C_店舗).mintFlag = gudt項目Data(C_店舗).mintFlag
         End With
         Return strRet
     End Function
@@ -440,10 +440,10 @@ Module ModH0511MT_Main
     Public Function fncBUMON_Nm_Get(ByVal intCd As Integer) As String
         Dim strRet As String = ""
         With gFrmプリント範囲
-            ' Same pattern as the store lookup, using index 6. Index 6 equals C_部門.
-            .gudt項目Data(6).mintFlag = 1
+            ' Same pattern as the store lookup, for the 部門 item.
+            .gudt項目Data(C_部門).mintFlag = 1
             strRet = .fncBumon_Nm_Get(intCd)
-            .gudt項目Data(6).mintFlag = gudt項目Data(6).mintFlag
+            .gudt項目Data(C_部門).mintFlag = gudt項目Data(C_部門).mintFlag
         End With
         Return strRet
     End Function
@@ -452,10 +452,10 @@ Module ModH0511MT_Main
     Public Function fncSIIRE_Nm_Get(ByVal intCd As Integer) As String
         Dim strRet As String = ""
         With gFrmプリント範囲
-            ' Same pattern using index 7, which equals C_仕入先.
-            .gudt項目Data(7).mintFlag = 1
+            ' Same pattern for the 仕入先 item.
+            .gudt項目Data(C_仕入先).mintFlag = 1
             strRet = .fncSiire_Nm_Get(intCd)
-            .gudt項目Data(7).mintFlag = gudt項目Data(7).mintFlag
+            .gudt項目Data(C_仕入先).mintFlag = gudt項目Data(C_仕入先).mintFlag
         End With
         Return strRet
     End Function

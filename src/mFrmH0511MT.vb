@@ -476,23 +476,23 @@ Public Class mFrmH0511MT
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "00000")
             .CntHP.mcntHP_Disp()
 
-            .Fkey(1) = True
-            .Fkey(3) = True
-            .Fkey(5) = True
-            .Fkey(6) = True
-            .Fkey(7) = True
-            .Fkey(8) = True
-            .Fkey(12) = False
-            .Fkey(13) = True
-            .Fkey(17) = True
+            .Fkey(C_F終了) = True
+            .Fkey(C_F中止) = True
+            .Fkey(C_F印刷) = True
+            .Fkey(C_F即印刷) = True
+            .Fkey(C_FＰＤＦ) = True
+            .Fkey(C_FＣＳＶ) = True
+            .Fkey(C_F実行) = False
+            .Fkey(C_F担当) = True
+            .Fkey(C_F設定) = True
             .subFkey_Function()
 
             subCommand_処理()
 
             .gblnSNAME_Home_get = True
             ' The date item defaults to today, given as a yyyyMMdd integer.
-            .gudt項目Data(3).mlngInitFrom = gintSTART_Date
-            .gudt項目Data(3).mlngInitTo = gintSTART_Date
+            .gudt項目Data(C_日付).mlngInitFrom = gintSTART_Date
+            .gudt項目Data(C_日付).mlngInitTo = gintSTART_Date
 
             subMainDataTable_Set()
 
@@ -663,73 +663,73 @@ Public Class mFrmH0511MT
         Call sub各項目定義変換処理(strData, 0)
 
         strData = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(strData, 1)
+        Call sub各項目定義変換処理(strData, C_店舗)
 
         '------------------------------------------- 基準年月日
         strData = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(strData, 2)
+        Call sub各項目定義変換処理(strData, C_年月)
         strData = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(strData, 3)
+        Call sub各項目定義変換処理(strData, C_日付)
 
         strData = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(strData, 4)
+        Call sub各項目定義変換処理(strData, C_大分)
 
         strData = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(strData, 5)
+        Call sub各項目定義変換処理(strData, C_分類)
 
         strData = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(strData, 6)
+        Call sub各項目定義変換処理(strData, C_部門)
 
         strData = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(strData, 7)
+        Call sub各項目定義変換処理(strData, C_仕入先)
 
         strData = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(strData, 8)
+        Call sub各項目定義変換処理(strData, C_メーカー)
 
         strData = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(strData, 9)
+        Call sub各項目定義変換処理(strData, C_商品)
 
         strData = Split(mXml画面定義.Xml得意先, ",")          ''顧客
-        Call sub各項目定義変換処理(strData, 10)
+        Call sub各項目定義変換処理(strData, C_得意先)
 
         strData = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(strData, 11)
+        Call sub各項目定義変換処理(strData, C_担当者)
 
         strData = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(strData, 12)
+        Call sub各項目定義変換処理(strData, C_クラス)
 
         strData = Split(mXml画面定義.Xml委託, ",")
-        Call sub各項目定義変換処理(strData, 13)
+        Call sub各項目定義変換処理(strData, C_委託)
 
         strData = Split(mXml画面定義.Xmlレポート, ",")
-        Call sub各項目定義変換処理(strData, 14)
+        Call sub各項目定義変換処理(strData, C_レポート)
 
         strData = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(strData, 15)
+        Call sub各項目定義変換処理(strData, C_レジ)
 
         strData = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(strData, 16)
+        Call sub各項目定義変換処理(strData, C_品番)
 
         strData = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(strData, 17)
+        Call sub各項目定義変換処理(strData, C_カラー)
 
         strData = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(strData, 18)
+        Call sub各項目定義変換処理(strData, C_サイズ)
 
         strData = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(strData, 19)
+        Call sub各項目定義変換処理(strData, C_季節)
 
         strData = Split(mXml画面定義.Xml年月日, ",")
-        Call sub各項目定義変換処理(strData, 20)
+        Call sub各項目定義変換処理(strData, C_年月日)
 
         strData = Split(mXml画面定義.Xml年月日２, ",")
-        Call sub各項目定義変換処理(strData, 21)
+        Call sub各項目定義変換処理(strData, C_年月日２)
 
         strData = Split(mXml画面定義.Xml年月日３, ",")
-        Call sub各項目定義変換処理(strData, 22)
+        Call sub各項目定義変換処理(strData, C_年月日３)
 
         strData = Split(mXml画面定義.Xml年月日４, ",")
-        Call sub各項目定義変換処理(strData, 23)
+        Call sub各項目定義変換処理(strData, C_年月日４)
 
         ' XmlSerializer leaves a field at Nothing when its element is missing from the file. In
         ' VB, comparing a String to Nothing is also True for "", so a missing or empty row is
@@ -737,13 +737,13 @@ Public Class mFrmH0511MT
         If mXml画面定義.Xml年月日５ = Nothing Then
         Else
             strData = Split(mXml画面定義.Xml年月日５, ",")
-            Call sub各項目定義変換処理(strData, 24)
+            Call sub各項目定義変換処理(strData, C_年月日５)
         End If
 
         If mXml画面定義.Xml店舗１ = Nothing Then
         Else
             strData = Split(mXml画面定義.Xml店舗１, ",")
-            Call sub各項目定義変換処理(strData, 27)
+            Call sub各項目定義変換処理(strData, C_店舗１)
         End If
 
         If mXml画面定義.Xmlテンダー = Nothing Then
@@ -755,32 +755,32 @@ Public Class mFrmH0511MT
 
         '-------ﾁｪｯｸﾎﾞｯｸｽｸﾘｱ------------------
         strData = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(strData, 1)
+        Call subチェックボックス定義変換処理(strData, C_チェック1)
 
         strData = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(strData, 2)
+        Call subチェックボックス定義変換処理(strData, C_チェック2)
 
         '-------ラジオボタン------------------
         strData = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(strData, 1)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ1)
 
         strData = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(strData, 2)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ2)
 
         strData = Split(mXml画面定義.Xmlラジオ3, ",")
-        Call subラジオボックス定義変換処理(strData, 3)
+        Call subラジオボックス定義変換処理(strData, C_ラジオ3)
 
         strData = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 1)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー1)
 
         strData = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 2)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー2)
 
         strData = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 3)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー3)
 
         strData = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(strData, 4)
+        Call sub帳票ヘッダー項目定義変換処理(strData, C_ヘッダー4)
         'プリンタ名称その他の設定
         gstrPrinterNm = mXml画面定義.Xmlプリンター
 
@@ -989,7 +989,7 @@ Public Class mFrmH0511MT
             ' Item 16 keeps From and To as strings because its defaults are " " and a run of "z",
             ' which are not numbers. For every other item, fields 13 and 14 must convert to
             ' numbers, or the conversion throws.
-            If intI = 16 Then
+            If intI = C_品番 Then
                 .mstrInitFrom = strData(13)
                 .mstrInitTo = Trim(strData(14))
             Else
@@ -1191,7 +1191,7 @@ Public Class mFrmH0511MT
             ' With gintIni処理店舗 = 99999 the store range stays open for input. Any other value skips
             ' to the date, because the store range is then fixed to one store.
             If gintIni処理店舗 = 99999 Then
-                If .gudt項目Data(1).mintFlag = 1 Then
+                If .gudt項目Data(C_店舗).mintFlag = 1 Then
                     .txt店舗From.Focus()
                 Else
                     .txt年月日From.Focus()
@@ -1255,17 +1255,17 @@ Public Class mFrmH0511MT
                 ' 0. Non-numeric text is first reset to the definition defaults so CInt does not
                 ' throw.
                 Select Case e
-                    Case 1, 2
+                    Case C_店舗F, C_店舗T
                         gdtbToknm.Clear()
                         '
                         gobjTOKNM.mintKaisya = gintIni会社
                         If IsNumeric(gFrmプリント範囲.txt店舗From.Text) = True Then
                         Else
-                            gFrmプリント範囲.txt店舗From.Text = gudt項目Data(1).mlngInitFrom
+                            gFrmプリント範囲.txt店舗From.Text = gudt項目Data(C_店舗).mlngInitFrom
                         End If
                         If IsNumeric(gFrmプリント範囲.txt店舗To.Text) = True Then
                         Else
-                            gFrmプリント範囲.txt店舗To.Text = gudt項目Data(1).mlngInitTo
+                            gFrmプリント範囲.txt店舗To.Text = gudt項目Data(C_店舗).mlngInitTo
                         End If
 
                         If CInt(gFrmプリント範囲.txt店舗From.Text) = CInt(gFrmプリント範囲.txt店舗To.Text) Then
@@ -1545,7 +1545,7 @@ Public Class mFrmH0511MT
         ' left out, so type 1 has 12 columns; otherwise it has 14. This matches fncCSV_Write_Item,
         ' which drops DKIN and DKINS under the same setting. Type 2 writes the first 8 headers,
         ' and any other type writes an empty title line.
-        With gudt帳票ヘッダー項目Data(2)
+        With gudt帳票ヘッダー項目Data(C_ヘッダー2)
             If gintRbn1_Type = 1 Then
                 strData = strData & .mstrHeaderNm1 & ","
                 strData = strData & .mstrHeaderNm2 & ","
@@ -1755,13 +1755,13 @@ Public Class mFrmH0511MT
             ' gintPrintType set to 1, 2 and 3, and 8 writes CSV. Every output first passes
             ' fnc実行条件チェック and needs at least one row of data.
             Select Case e
-                Case 17
+                Case C_F設定
                     FrmH0511MT_設定 = New FrmH0511MT_設定
                     FrmH0511MT_設定.ShowDialog()
                     FrmH0511MT_設定 = Nothing
 
                     .CntFP.cntsubFP_Disp(1)
-                Case 1
+                Case C_F終了
 
                     ' The operator number is copied back from the dialog before closing, so
                     ' FormClosed saves the value last used there.
@@ -1770,7 +1770,7 @@ Public Class mFrmH0511MT
                     .Close()
                     Me.Close()
 
-                Case 5
+                Case C_F印刷
                     If fnc実行条件チェック() = True Then
                         ' 帳票指定された場合
                         If Fncデータ取得実行() = True Then
@@ -1780,7 +1780,7 @@ Public Class mFrmH0511MT
                         End If
                     End If
 
-                Case 6
+                Case C_F即印刷
                     If fnc実行条件チェック() = True Then
                         ' 帳票指定された場合
                         If Fncデータ取得実行() = True Then
@@ -1806,7 +1806,7 @@ Public Class mFrmH0511MT
                         End If
                     End If
 
-                Case 7
+                Case C_FＰＤＦ
                     If fnc実行条件チェック() = True Then
                         ' 帳票指定された場合
                         If Fncデータ取得実行() = True Then
@@ -1835,7 +1835,7 @@ Public Class mFrmH0511MT
                         End If
                     End If
 
-                Case 8
+                Case C_FＣＳＶ
                     If fnc実行条件チェック() = True Then
                         ' 帳票指定された場合
                         If Fncデータ取得実行() = True Then
@@ -1909,7 +1909,7 @@ Public Class mFrmH0511MT
 
         With gFrm特別集計
             '店舗範囲
-            If gudt項目Data(1).mintFlag = 0 Then
+            If gudt項目Data(C_店舗).mintFlag = 0 Then
                 .gintInTenpo_F = 0
                 .gintInTenpo_T = 99999
             Else
@@ -1922,7 +1922,7 @@ Public Class mFrmH0511MT
             End If
 
             '日付範囲
-            If gudt項目Data(3).mintFlag = 0 Then
+            If gudt項目Data(C_日付).mintFlag = 0 Then
                 .gintInDate_F = 0
                 .gintInDate_T = 99999999
             Else
@@ -1930,7 +1930,7 @@ Public Class mFrmH0511MT
                 ' yyyyMMdd integer. The To box is read only when item 3 is set to use it;
                 ' otherwise the range is that single day.
                 intFrom = CInt(Replace(gFrmプリント範囲.txt日付From.Text, "/", ""))
-                If gudt項目Data(3).mintToTxtFlag = 1 Then
+                If gudt項目Data(C_日付).mintToTxtFlag = 1 Then
                     intTo = CInt(Replace(gFrmプリント範囲.txt日付To.Text, "/", ""))
                 Else
                     intTo = intFrom
@@ -1940,12 +1940,12 @@ Public Class mFrmH0511MT
             End If
 
             'カラー範囲
-            If gudt項目Data(17).mintFlag = 0 Then
+            If gudt項目Data(C_カラー).mintFlag = 0 Then
                 .gintInCd_F = 0
                 .gintInCd_T = 999
             Else
                 .gintInCd_F = CInt(gFrmプリント範囲.txtカラーFrom.Text)
-                If gudt項目Data(17).mintToTxtFlag = 1 Then
+                If gudt項目Data(C_カラー).mintToTxtFlag = 1 Then
                     .gintInCd_T = CInt(gFrmプリント範囲.txtカラーTo.Text)
                 Else
                     .gintInCd_T = CInt(gFrmプリント範囲.txtカラーFrom.Text)

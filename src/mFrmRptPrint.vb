@@ -135,7 +135,7 @@ Public Class mFrmRptPrint
     Private Sub sub改頁()
         Dim intI As Integer
         Dim strCaption() As String
-        With gudt帳票ヘッダー項目Data(1)
+        With gudt帳票ヘッダー項目Data(C_ヘッダー1)
             strCaption = New String() {"", .mstrHeaderNm1, .mstrHeaderNm2, .mstrHeaderNm3, .mstrHeaderNm4, .mstrHeaderNm5, _
                                        .mstrHeaderNm6, .mstrHeaderNm7, .mstrHeaderNm8, .mstrHeaderNm9, .mstrHeaderNm10}
         End With
