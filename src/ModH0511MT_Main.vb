@@ -305,7 +305,6 @@ Module ModH0511MT_Main
     Public Const C_F設定 As Integer = 17
     '******************************************************************************
     'フォームフィールド定数【styyymmdd_name】型定義
-    'フォームフィールド定数【styyymmdd_name】型定義
     Public Const C_店舗 As Integer = 1
     Public Const C_年月 As Integer = 2
     Public Const C_日付 As Integer = 3
@@ -336,7 +335,7 @@ Module ModH0511MT_Main
 
     'フレームボックス定数【DBNRI_FROi】型定義
     Public Const C_テンダー As Integer = 23
-    '開始コード、終了コード格納配列の要素定数【FROM=偶数　TO=奇数】型定義
+    '開始コード、終了コード格納配列の要素定数【FROM=奇数　TO=偶数】型定義
     Public Const C_店舗F As Integer = 1
     Public Const C_年月F As Integer = 3
     Public Const C_日付F As Integer = 5
